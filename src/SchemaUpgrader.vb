@@ -1,0 +1,161 @@
+Imports ZalvaRen.Cimera.Common
+Imports ZalvaRen.Cimera.Server
+
+Public Class SchemaUpgrader
+    ''' <summary>
+    ''' Returns 0 on success, or the first code above 4 met. rstrInitialSchemaLevel is the level
+    ''' read at the start. rstrFinalSchemaLevel is set only if the upgrade step returned without
+    ''' error.
+    ''' </summary>
+    Public Shared Function UpgradeDB(ByVal rzDBAccessor As Common.DBAccessor, ByRef rstrInitialSchemaLevel As String, ByRef rstrFinalSchemaLevel As String, rzErr As Common.ErrorInfo) As Integer
+        Dim lzStatus As Common.CimeraStatus = Nothing
+        Dim lintRetVal As Integer
+
+        Dim lstrSQL = "SELECT * FROM " & rzDBAccessor.GetTableRef("SYS")
+
+        ' Errors from this first read go to a separate ErrorInfo, not to rzErr.
+        lintRetVal = SystemStatusControl.GetSystemStatus(rzDBAccessor, lzStatus, New Common.ErrorInfo)
+        If lintRetVal > 4 Then
+            Return lintRetVal
+        End If
+
+        Dim lzDBAdmin As DBAdministrator = New DBAdministrator(rzDBAccessor)
+        Dim lzInitialSchemaLevel As Common.SchemaLevel = lzStatus.DBSchemaLevel
+        rstrInitialSchemaLevel = lzInitialSchemaLevel.ToString
+        ' The target is always the last level in gcstrSchemaList.
+        Dim lzFinalSchemaLevel As Common.SchemaLevel = gzSchemas.Item(gzSchemas.Count - 1)
+        Dim lzCurrentSchemaLevel As Common.SchemaLevel = lzInitialSchemaLevel
+
+        Dim blnNeedNewIndexes As Boolean = False
+
+        Dim blnGoAgain As Boolean = True
+        While blnGoAgain
+            ' Other database types run the step without a transaction here. The commit below
+            ' happens only if one is open.
+            If rzDBAccessor.DbInfo.DBType = DbInfo.DBSystemType.CimeraSQLServer Then 'start a transaction so everything is done all or nothing
+                lintRetVal = rzDBAccessor.StartTransaction(rzErr)
+                If lintRetVal > 4 Then
+                    Return lintRetVal
+                End If
+            End If
+
+            ' The status before the step is kept so it can be restored once the new level is
+            ' recorded.
+            Dim lzStatus2 As Common.CimeraStatus = Nothing
+            lintRetVal = SystemStatusControl.GetSystemStatus(rzDBAccessor, lzStatus2, rzErr)
+            If lintRetVal > 4 Then
+                Return lintRetVal
+            End If
+            Dim lenumNewStatus As Common.CimeraStatus.DBStatus = Common.CimeraStatus.DBStatus.kDBStatusSchemaUpgradeInProgress
+            lintRetVal = SystemStatusControl.SetSystemStatus(rzDBAccessor, lenumNewStatus, rzErr)
+            If lintRetVal > 4 Then
+                Return lintRetVal
+            End If
+
+            ' Cases match the level's text exactly and must follow gcstrSchemaList. 9.1.0, the
+            ' last level, has no case, so an up-to-date database falls to Case Else and its level
+            ' is rewritten unchanged.
+            Select Case lzCurrentSchemaLevel.ToString
+                Case "4.0.0"
+                    lintRetVal = Upgrade4_0_0to5_0_0.Upgrade(lzDBAdmin, lzInitialSchemaLevel, lzFinalSchemaLevel, blnNeedNewIndexes, lzCurrentSchemaLevel, rzErr)
+                    If lintRetVal > 4 Then
+                        Return lintRetVal
+                    End If
+                Case "5.0.0"
+                    lintRetVal = Upgrade5_0_0to5_1_0.Upgrade(lzDBAdmin, lzInitialSchemaLevel, lzFinalSchemaLevel, blnNeedNewIndexes, lzCurrentSchemaLevel, rzErr)
+                    If lintRetVal > 4 Then
+                        Return lintRetVal
+                    End If
+                Case "5.1.0"
+                    lintRetVal = Upgrade5_1_0to5_1_1.Upgrade(lzDBAdmin, lzInitialSchemaLevel, lzFinalSchemaLevel, blnNeedNewIndexes, lzCurrentSchemaLevel, rzErr)
+                    If lintRetVal > 4 Then
+                        Return lintRetVal
+                    End If
+                Case "5.1.1"
+                    lintRetVal = Upgrade5_1_1to5_2_0.Upgrade(lzDBAdmin, lzInitialSchemaLevel, lzFinalSchemaLevel, blnNeedNewIndexes, lzCurrentSchemaLevel, rzErr)
+                    If lintRetVal > 4 Then
+                        Return lintRetVal
+                    End If
+                Case "5.2.0"
+                    lintRetVal = Upgrade5_2_0to6_0_0.Upgrade(lzDBAdmin, lzInitialSchemaLevel, lzFinalSchemaLevel, blnNeedNewIndexes, lzCurrentSchemaLevel, rzErr)
+                    If lintRetVal > 4 Then
+                        Return lintRetVal
+                    End If
+                Case "6.0.0"
+                    lintRetVal = upgrade6_0_0to7_0_0.Upgrade(lzDBAdmin, lzInitialSchemaLevel, lzFinalSchemaLevel, blnNeedNewIndexes, lzCurrentSchemaLevel, rzErr)
+                    If lintRetVal > 4 Then
+                        Return lintRetVal
+                    End If
+                Case "7.0.0"
+                    lintRetVal = upgrade7_0_0to8_0_0.Upgrade(lzDBAdmin, lzInitialSchemaLevel, lzFinalSchemaLevel, blnNeedNewIndexes, lzCurrentSchemaLevel, rzErr)
+                    If lintRetVal > 4 Then
+                        Return lintRetVal
+                    End If
+                Case "8.0.0"
+                    lintRetVal = upgrade8_0_0to8_0_1.Upgrade(lzDBAdmin, lzInitialSchemaLevel, lzFinalSchemaLevel, blnNeedNewIndexes, lzCurrentSchemaLevel, rzErr)
+                    If lintRetVal > 4 Then
+                        Return lintRetVal
+                    End If
+                Case "8.0.1"
+                    ' Oracle databases cannot go past 8.0.1. The step to 9.0.0 is refused with
+                    ' CSU034.
+                    If rzDBAccessor.DbInfo.DBType = DbInfo.DBSystemType.CimeraOracle Then
+                        Return rzErr.AddError(CimeraUtilError.CSU034)
+                    End If
+                    lintRetVal = upgrade8_0_1to9_0_0.Upgrade(lzDBAdmin, lzInitialSchemaLevel, lzFinalSchemaLevel, blnNeedNewIndexes, lzCurrentSchemaLevel, rzErr)
+                    If lintRetVal > 4 Then
+                        Return lintRetVal
+                    End If
+                Case "9.0.0"
+                    lintRetVal = upgrade9_0_0to9_1_0.Upgrade(lzDBAdmin, lzInitialSchemaLevel, lzFinalSchemaLevel, blnNeedNewIndexes, lzCurrentSchemaLevel, rzErr)
+                    If lintRetVal > 4 Then
+                        Return lintRetVal
+                    End If
+                Case Else
+                    blnGoAgain = False 'if we don't recognize the current schema level we're at simply stop
+            End Select
+
+            rstrFinalSchemaLevel = lzCurrentSchemaLevel.ToString
+
+            ' With no WHERE clause, every row of the SYS table gets the new level.
+            lstrSQL = "UPDATE " & rzDBAccessor.GetTableRef("SYS") & " SET " & "SYSDBSchema" & "='" & lzCurrentSchemaLevel.ToString & "'"
+            lintRetVal = lzDBAdmin.DBAccessor.ExecuteCommand(lstrSQL, False, "SchemaUpgrader::UpgradeDB", rzErr)
+            If lintRetVal > 4 Then
+                Return lintRetVal
+            End If
+
+            ' A failure restoring the status returns 4, below the error threshold, after the level
+            ' has already been written.
+            lintRetVal = SystemStatusControl.SetSystemStatus(rzDBAccessor, lzStatus2.Status, rzErr)
+            If lintRetVal > 4 Then
+                Return 4
+            End If
+            If rzDBAccessor.InTransaction Then
+                lintRetVal = rzDBAccessor.CommitTransaction(rzErr)
+                If lintRetVal > 4 Then
+                    Return lintRetVal
+                End If
+            End If
+            ' The loop always ends after one pass, so one call applies at most one upgrade step.
+            Exit While
+        End While
+
+        ' Indexes are rebuilt after the commit, outside any transaction, from the schema file of
+        ' the level reached.
+        If blnNeedNewIndexes Then
+
+            Dim lzSchema As Common.DBSchema = Nothing
+            lintRetVal = Common.DBSchema.LoadSchema(gstrSchemaPath, lzCurrentSchemaLevel, lzSchema, rzErr)
+            If lintRetVal > 4 Then
+                Return lintRetVal
+            End If
+
+            lintRetVal = lzDBAdmin.CreateAllIndexes(lzSchema, rzErr)
+            If lintRetVal > 4 Then
+                Return lintRetVal
+            End If
+        End If
+
+        Return 0
+    End Function
+End Class
