@@ -1,0 +1,3 @@
+''' <summary>Placeholder: filled by the configuration model work.</summary>
+Public Class WorkingCalendar
+End Class
