@@ -253,7 +253,7 @@ Partial Public Class Form_Database
             ' by hand.
             Select Case CType(cboDBType.Value, DbInfo.DBSystemType)
 
-                Case DbInfo.DBSystemType.AccessDB
+                Case DbInfo.DBSystemType.Access
                     Select Case CType(cboConnType.Value, DbInfo.DBConnectionType)
                         Case DbInfo.DBConnectionType.ODBC
                             txtConnString.Text = "Driver={Microsoft Access Driver (*.mdb)};DBQ=<path to mdb(relative to the Cimera Server)>.mdb;"
@@ -335,7 +335,7 @@ Partial Public Class Form_Database
 
         If cboDBType.Value Is Nothing OrElse cboConnType.Value Is Nothing OrElse txtConnString.Text.Trim = "" Then
             cmdTestConn.Enabled = False
-        ElseIf DirectCast(cboDBType.Value, DbInfo.DBSystemType) = DbInfo.DBSystemType.AccessDB Then
+        ElseIf DirectCast(cboDBType.Value, DbInfo.DBSystemType) = DbInfo.DBSystemType.Access Then
             cmdTestConn.Enabled = True
         Else
             cmdTestConn.Enabled = (txtUpdateUserid.Text.Trim <> "" AndAlso txtQueryUserid.Text.Trim <> "")

@@ -200,16 +200,13 @@ Partial Public Class Form_Database
 
     '-------------------------------------------------------------------------------
     ' Procedure:   cboDBType_ValueChanged
-    ' Description: Adjust available database connection options to match available database types
+    ' Description: Set Unicode and lock or unlock the credential fields to match the database type
     '-------------------------------------------------------------------------------
     Private Sub cboDBType_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboDBType.ValueChanged
 
         Dim eDBType As DbInfo.DBSystemType
 
         Try
-            ' The list is cleared so that connection types from the previous DB type never remain.
-            cboConnType.Items.Clear()
-
             eDBType = cboDBType.SelectedItem.DataValue
 
             Select Case eDBType
@@ -230,8 +227,6 @@ Partial Public Class Form_Database
                     txtQueryPassword.Text = ""
                     txtQueryPassword.ReadOnly = True
 
-                    cboConnType.Items.Add(DbInfo.DBConnectionType.AccessOLEDB, DbInfo.DBConnectionType.AccessOLEDB.ToString)
-                    cboConnType.Items.Add(DbInfo.DBConnectionType.AccessODBC, DbInfo.DBConnectionType.AccessODBC.ToString)
                 Case DbInfo.DBSystemType.Oracle
                     ' Switching to Oracle or SQL Server unchecks Unicode and unlocks the
                     ' credential fields, but does not restore any text cleared by a previous
@@ -245,7 +240,6 @@ Partial Public Class Form_Database
                     txtQueryUserid.ReadOnly = False
                     txtQueryPassword.ReadOnly = False
 
-                    cboConnType.Items.Add(DbInfo.DBConnectionType.OracleODBC, DbInfo.DBConnectionType.OracleODBC.ToString)
                 Case DbInfo.DBSystemType.SQLServer
                     chkUnicode.Checked = False
                     chkUnicode.Enabled = True
@@ -256,13 +250,7 @@ Partial Public Class Form_Database
                     txtQueryUserid.ReadOnly = False
                     txtQueryPassword.ReadOnly = False
 
-                    cboConnType.Items.Add(DbInfo.DBConnectionType.SQLServerODBC, DbInfo.DBConnectionType.SQLServerODBC.ToString)
             End Select
-
-            ' The last entry becomes the default, e.g. AccessODBC for Access. For any other DB
-            ' type the list is empty, the index is -1, nothing is selected, and the OK check on
-            ' cboConnType then fails.
-            cboConnType.SelectedIndex = cboConnType.Items.Count - 1
 
         Catch ex As Exception
             Form_ErrorDisplay.Display(CimeraUtilError.CSU001(ex))

@@ -56,6 +56,7 @@ Module Globals
             gstrMetaDataPath = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\ZalvaRen\Cimera\Server Utilities\"
 
             gzSchemas = New Common.SchemaLevelList(gcstrSchemaList)
+            AddHandler Application.ThreadException, AddressOf OnThreadException
             Dim frmMain As New Form_Databases
             frmMain.Show()
 

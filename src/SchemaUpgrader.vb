@@ -32,7 +32,7 @@ Public Class SchemaUpgrader
         While blnGoAgain
             ' Other database types run the step without a transaction here. The commit below
             ' happens only if one is open.
-            If rzDBAccessor.DbInfo.DBType = DbInfo.DBSystemType.CimeraSQLServer Then 'start a transaction so everything is done all or nothing
+            If rzDBAccessor.DbInfo.DBType = DbInfo.DBSystemType.SQLServer Then 'start a transaction so everything is done all or nothing
                 lintRetVal = rzDBAccessor.StartTransaction(rzErr)
                 If lintRetVal > 4 Then
                     Return lintRetVal
@@ -97,9 +97,9 @@ Public Class SchemaUpgrader
                         Return lintRetVal
                     End If
                 Case "8.0.1"
-                    ' Oracle databases cannot go past 8.0.1. The step to 9.0.0 is refused with
+                    ' Access (JET) databases cannot go past 8.0.1. The step to 9.0.0 is refused with
                     ' CSU034.
-                    If rzDBAccessor.DbInfo.DBType = DbInfo.DBSystemType.CimeraOracle Then
+                    If rzDBAccessor.DbInfo.DBType = DbInfo.DBSystemType.Access Then
                         Return rzErr.AddError(CimeraUtilError.CSU034)
                     End If
                     lintRetVal = upgrade8_0_1to9_0_0.Upgrade(lzDBAdmin, lzInitialSchemaLevel, lzFinalSchemaLevel, blnNeedNewIndexes, lzCurrentSchemaLevel, rzErr)
