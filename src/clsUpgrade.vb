@@ -37,7 +37,7 @@ Public Class Upgrade5_0_0to5_1_0
             lerInfo = New ErrorInfo
 
             ' When processing fails, the return comes before Update, so no CI row is written back.
-            li_rc = ProcessUserData(lstrItemLibrary, ds, lerInfo)
+            li_rc = ProcessUserData(lstrItemLibrary, ds, rzErr)
             If (li_rc > 4) Then Return li_rc
 
             ' Only rows whose user data was reassigned are modified, so only those are written
@@ -54,7 +54,7 @@ Public Class Upgrade5_0_0to5_1_0
             lda.Fill(ds)
 
             lerInfo = New ErrorInfo
-            li_rc = ProcessUserData(lstrItemLibrary, ds, lerInfo)
+            li_rc = ProcessUserData(lstrItemLibrary, ds, rzErr)
 
             If li_rc > 4 Then
                 Return li_rc

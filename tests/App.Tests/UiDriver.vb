@@ -1,15 +1,18 @@
 ''' <summary>
 ''' Answers the program's modal windows as a user would: each queued step waits, on a timer of the
-''' UI thread, for the next window it accepts and acts on it. What Form_ErrorDisplay and message
-''' boxes showed is kept in Shown.
+''' UI thread, for the next window it accepts and then acts on it from the window's message queue,
+''' so a window the action opens in turn can be answered by the next step; a window answered
+''' once is offered to later steps after half a second. What Form_ErrorDisplay
+''' and message boxes showed is kept in Shown; a failing action is kept in Failure.
 ''' </summary>
 Friend Class UiDriver
     Implements IDisposable
 
     Private ReadOnly mzTimer As New Timer With {.Interval = 50}
-    Private ReadOnly mzSteps As New Queue(Of Func(Of Form, Boolean))
-    Private ReadOnly mzHandled As New HashSet(Of Form)
+    Private ReadOnly mzSteps As New Queue(Of KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)))
+    Private ReadOnly mzHandled As New Dictionary(Of Form, Date)
     Public ReadOnly Shown As New List(Of String)
+    Public Failure As Exception
 
     Public Sub New()
         AddHandler mzTimer.Tick, AddressOf Tick
@@ -18,12 +21,7 @@ Friend Class UiDriver
 
     ''' <summary>Runs rzAction on the next window of type T.</summary>
     Public Function Answer(Of T As Form)(ByVal rzAction As Action(Of T)) As UiDriver
-        mzSteps.Enqueue(Function(f)
-                            If TypeOf f IsNot T Then Return False
-                            rzAction(DirectCast(f, T))
-                            Return True
-                        End Function)
-        Return Me
+        Return AddStep(Function(f) TypeOf f Is T, Sub(f) rzAction(DirectCast(f, T)))
     End Function
 
     ''' <summary>Keeps the messages of the next Form_ErrorDisplay and closes it.</summary>
@@ -36,31 +34,38 @@ Friend Class UiDriver
 
     ''' <summary>Keeps the caption of the next message box and presses the button with that text.</summary>
     Public Function AnswerMessageBox(ByVal rstrButton As String) As UiDriver
-        mzSteps.Enqueue(Function(f)
-                            If Not f.GetType.FullName.Contains("MessageBox") Then Return False
-                            Shown.Add(f.Text)
-                            For Each zButton As Button In f.Controls.OfType(Of Button)()
-                                If zButton.Text.Replace("&", "") = rstrButton Then zButton.PerformClick()
-                            Next
-                            Return True
-                        End Function)
+        Return AddStep(Function(f) f.GetType.FullName.Contains("MessageBox"),
+                       Sub(f)
+                           Shown.Add(f.Text)
+                           f.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = rstrButton).PerformClick()
+                       End Sub)
+    End Function
+
+    Private Function AddStep(ByVal rzAccepts As Func(Of Form, Boolean), ByVal rzAction As Action(Of Form)) As UiDriver
+        mzSteps.Enqueue(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))(rzAccepts, rzAction))
         Return Me
     End Function
 
-    Public ReadOnly Property Done As Boolean
-        Get
-            Return mzSteps.Count = 0
-        End Get
-    End Property
+    ''' <summary>Fails the test if an action failed or a step found no window.</summary>
+    Public Sub Verify()
+        If Failure IsNot Nothing Then Throw New Exception("A window's action failed", Failure)
+        Assert.True(mzSteps.Count = 0, mzSteps.Count & " window(s) never came")
+    End Sub
 
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
         If mzSteps.Count = 0 Then Return
-        Dim zForms() As Form = Application.OpenForms.Cast(Of Form)().ToArray
-        For zintIndex As Integer = zForms.Length - 1 To 0 Step -1
-            Dim zForm As Form = zForms(zintIndex)
-            If zForm.Visible AndAlso Not mzHandled.Contains(zForm) AndAlso mzSteps.Peek()(zForm) Then
-                mzHandled.Add(zForm)
-                mzSteps.Dequeue()
+        For Each zForm As Form In Application.OpenForms.Cast(Of Form)().Reverse.ToArray
+            If zForm.Visible AndAlso (Not mzHandled.ContainsKey(zForm) OrElse Now > mzHandled(zForm).AddSeconds(0.5)) AndAlso mzSteps.Peek().Key(zForm) Then
+                Dim zAction As Action(Of Form) = mzSteps.Dequeue().Value
+                mzHandled(zForm) = Now
+                zForm.BeginInvoke(New Action(Sub()
+                                                 Try
+                                                     zAction(zForm)
+                                                 Catch ex As Exception
+                                                     Failure = If(Failure, ex)
+                                                     zForm.Close()
+                                                 End Try
+                                             End Sub))
                 Return
             End If
         Next
