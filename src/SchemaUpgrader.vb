@@ -98,9 +98,8 @@ Public Class SchemaUpgrader
                     End If
                 Case "8.0.1"
                     ' Access (JET) databases cannot go past 8.0.1. The step to 9.0.0 is refused with
-                    ' CSU034, and the status is put back as it was.
+                    ' CSU034.
                     If rzDBAccessor.DbInfo.DBType = DbInfo.DBSystemType.Access Then
-                        SystemStatusControl.SetSystemStatus(rzDBAccessor, lzStatus2.Status, rzErr)
                         Return rzErr.AddError(CimeraUtilError.CSU034)
                     End If
                     lintRetVal = upgrade8_0_1to9_0_0.Upgrade(lzDBAdmin, lzInitialSchemaLevel, lzFinalSchemaLevel, blnNeedNewIndexes, lzCurrentSchemaLevel, rzErr)

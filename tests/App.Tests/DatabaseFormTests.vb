@@ -100,7 +100,7 @@ Public Class DatabaseFormTests
                 Assert.Equal({"Other Test database Other"}, Listed(zForm))
             End Sub, NewCimeraDb("Other"))
 
-        Assert.Equal(2, zShown.Count)
+        Assert.Equal({"One or more fields were in error", "One or more fields were in error"}, zShown)
         Assert.False(File.Exists(gzCimeraDbConfigMgr.ConfigFile))
     End Sub
 
@@ -135,7 +135,7 @@ Public Class DatabaseFormTests
                 Assert.Equal({"CimeraDbo Test database CimeraDbo", "Other Test database Other"}, Listed(zForm))
             End Sub, NewCimeraDb("CimeraDbo"), NewCimeraDb("Other"))
 
-        Assert.Equal(2, zShown.Count)
+        Assert.Equal({"No Changes Made!", "One or more fields were in error"}, zShown)
         Assert.False(File.Exists(gzCimeraDbConfigMgr.ConfigFile))
     End Sub
 

@@ -102,7 +102,8 @@ Public Class MainWindowTests
             zDriver.Answer(zFill).AnswerMessageBox("No").Answer(Of Form_CreateAccessDB)(Sub(f) f.cmdCancel.PerformClick())
             ClickMenu(zForm, "Create JET")
             zDriver.Verify()
-            Assert.Equal({"Confirm Replace"}, zDriver.Shown.Skip(1))
+            Assert.StartsWith("Database already exists. Do you want to replace it?", zDriver.Shown(1))
+            Assert.Equal(2, zDriver.Shown.Count)
         End Using
     End Sub
 

@@ -32,11 +32,11 @@ Friend Class UiDriver
                                             End Sub)
     End Function
 
-    ''' <summary>Keeps the caption of the next message box and presses the button with that text.</summary>
+    ''' <summary>Keeps the text of the next message box (kept by Mono in msgbox_text) and presses the button with that text.</summary>
     Public Function AnswerMessageBox(ByVal rstrButton As String) As UiDriver
         Return AddStep(Function(f) f.GetType.FullName.Contains("MessageBox"),
                        Sub(f)
-                           Shown.Add(f.Text)
+                           Shown.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
                            f.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = rstrButton).PerformClick()
                        End Sub)
     End Function

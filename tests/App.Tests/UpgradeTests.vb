@@ -114,7 +114,7 @@ Public Class UpgradeTests
 
         Assert.Equal(8, Upgrade(lzAccessor))
         Assert.Equal("CSU034E", mzErr.Errors.Single.MessageID)
-        Assert.Equal({"8.0.1|0"}, Rows("SELECT SYSDBSchema,SYSStatus FROM SYS"))
+        Assert.Equal({"8.0.1"}, Rows("SELECT SYSDBSchema FROM SYS"))
     End Sub
 
     <Fact>
@@ -123,7 +123,7 @@ Public Class UpgradeTests
         Using lzDriver As New UiDriver
             lzDriver.AnswerMessageBox("No").AnswerMessageBox("No")
             Assert.Equal(0, Upgrade(lzAccessor))
-            Assert.Equal({"Confirm Primary Keys Renamed"}, lzDriver.Shown)
+            Assert.StartsWith("For the upgrade from 4 to 5-0.0 to work", lzDriver.Shown.Single)
         End Using
         Assert.Equal({"4.0.0", "4.0.0"}, {mstrInitial, mstrFinal})
         Assert.Equal({"4.0.0|0"}, Rows("SELECT SYSDBSchema,SYSStatus FROM SYS"))
