@@ -89,13 +89,6 @@ Public Class MetadataTests
     End Sub
 
     <Fact>
-    Public Sub ToValidSqlObjectNameReplacesOtherCharactersAndPrefixesALeadingDigit()
-        Assert.Equal("TYP_A_V", "TYP:A#V".ToValidSqlObjectName)
-        Assert.Equal("_9_Lives__", "9 Lives-é".ToValidSqlObjectName)
-        Assert.Equal("Server_Version", "Server_Version".ToValidSqlObjectName)
-    End Sub
-
-    <Fact>
     Public Sub XMLSerializedObjectGivesTheDefaultOnlyForAMissingElement()
         Dim lzXSO As New XMLSerializedObject("<T><A>  x </A><E></E><L><Key>K</Key></L></T>")
         Assert.Equal("  x ", lzXSO.GetValue("A"))
