@@ -269,7 +269,9 @@ Public Class Form_Databases
                 zErr.AddError(CimeraUtilError.CSU019)
                 Form_ErrorDisplay.Display(zErr)
             Else
-                Form_ErrorDisplay.Display(CimeraUtilError.CSU017(rzEntry.CimeraDb.DBID, zstrInitialLevel, zstrFinalLevel))
+                ' Shown after what the upgrade gathered, such as its cancellation.
+                zErr.AddError(CimeraUtilError.CSU017(rzEntry.CimeraDb.DBID, zstrInitialLevel, zstrFinalLevel))
+                Form_ErrorDisplay.Display(zErr)
             End If
         Finally
             zDBAccessor.Disconnect(New ErrorInfo)

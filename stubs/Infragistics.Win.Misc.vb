@@ -12,6 +12,11 @@ Namespace Infragistics.Win.Misc
 
     Public Class UltraButton
         Inherits Button
+
+        Public Sub New()
+            ' Mono draws no caption when a scaled-down button's text area is shorter than one line.
+            Me.Padding = New Padding(0, -3, 0, -3)
+        End Sub
     End Class
 
     Public Class UltraGroupBox

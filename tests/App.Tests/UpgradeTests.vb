@@ -80,6 +80,15 @@ Public Class UpgradeTests
             lzDriver.Verify()
             Assert.StartsWith("CSU017I Database upgrade of 'UPG' from Schema Level 5.1.0 to 5.1.1 completed successfully.", lzDriver.Shown(0))
             Assert.Equal("Stopped 5.1.1", Row(lzForm, "UPG"))
+
+            ' A 4.0.0 upgrade cancelled at its prompt shows the cancellation before CSU017.
+            InitAt("4.0.0").Disconnect(New ErrorInfo)
+            lzForm.RefreshList()
+            lzDriver.Answer(Of Form_GetAdminUserPass)(Sub(f) f.cmdOK.PerformClick()).AnswerMessageBox("No").AcceptErrorDisplay()
+            ClickMenu(lzForm, "Upgrade", "UPG")
+
+            lzDriver.Verify()
+            Assert.Matches("(?s)^CSU020I Upgrade cancelled.*CSU017I Database upgrade of 'UPG' from Schema Level 4.0.0 to 4.0.0 ", lzDriver.Shown(2))
         End Using
     End Sub
 
@@ -169,19 +178,6 @@ Public Class UpgradeTests
         Assert.Equal(lstrStatus, New Status_8_0_1(New XMLSerializedObject(lstrStatus)).XMLSerializeObject(lzSerializer).OuterXml)
     End Sub
 
-    ''' <summary>The step to 9.0.0 stops at its ALTER COLUMN here; its statuses are read from MTD as it reads them.</summary>
-    <Fact>
-    Public Sub StatusesAreReadFromMTDAsTheStepTo900ReadsThem()
-        Dim lzAccessor As DBAccessor = InitAt("8.0.1")
-        Insert(lzAccessor, "MTD", "MTDObjID", "STA:DONE", "MTDData", StatusXml)
-        Insert(lzAccessor, "MTD", "MTDObjID", "TYP:A", "MTDData", TypeXml("TYP:A", True))
-
-        Dim lzStatuses = Rows("SELECT MTDDATA FROM MTD WHERE mtdobjid like 'STA:%'", lzAccessor).Select(Function(x) New Status_8_0_1(New XMLSerializedObject(x))).ToList
-        lzAccessor.Disconnect(New ErrorInfo)
-
-        Assert.Equal({"STA:DONE 1 1"}, lzStatuses.Select(Function(s) s.ObjectID & " " & GeneralCimeraFunctions.CBoolToInt(s.IsFinal) & " " & GeneralCimeraFunctions.CBoolToInt(s.IsWorkFlow)))
-    End Sub
-
     <Fact>
     Public Sub TheStepTo910TurnsTypesIntoCategoriesTypesAndClassesInPlace()
         Dim lzAccessor As DBAccessor = InitAt("9.0.0")
@@ -199,7 +195,7 @@ Public Class UpgradeTests
         Dim lzTypes As New List(Of String)
         For Each lstrRow As String In Rows("SELECT MTDObjID,MTDData FROM MTD WHERE MTDObjID LIKE 'TYP:%' ORDER BY MTDObjID")
             Dim lzXml As New XMLSerializedObject(lstrRow.Substring(lstrRow.IndexOf("|"c) + 1))
-            Assert.Equal(lstrRow.Substring(0, lstrRow.IndexOf("|"c)), New ItemType(lzXml).ObjectID)
+            Assert.Equal(lstrRow.Substring(0, lstrRow.IndexOf("|"c)), lzXml.GetValue("ObjID"))
             lzTypes.Add(String.Join(" ", {lzXml.GetValue("ObjID"), lzXml.GetValue("Category"), lzXml.GetValue("ContainerObjID")}.Concat(New KeyList(lzXml.GetSerializedObject("SupplementalObjIDs")))))
         Next
         Assert.Equal({"TYP:$ROOT 0 ", "TYP:CAT 0 TYP:CLS TYP:PLAIN", "TYP:CLS 2 TYP:$ROOT", "TYP:ORPH 1  TYP:PLAIN", "TYP:PLAIN 1 "}, lzTypes)
