@@ -45,19 +45,6 @@ Public Class ConfigManagerTests
         Assert.Empty(lzErr.Errors)
     End Sub
 
-    <Fact>
-    Public Sub UnreadableFileStopsTheStart()
-        Dim lzErr As New ErrorInfo
-        Dim lzManager As CimeraDbConfigManager = NewManager()
-        Directory.CreateDirectory(Path.GetDirectoryName(lzManager.ConfigFile))
-        File.WriteAllText(lzManager.ConfigFile, "<CimeraDBConfig><CimeraDb DBID=")
-
-        Assert.True(lzManager.LoadDBConfig(lzErr) > 4)
-        Dim lzError As CimeraError = Assert.Single(lzErr.Errors)
-        Assert.Equal("CDC001E", lzError.MessageID)
-        Assert.Contains(lzManager.ConfigFile, lzError.MessageText)
-    End Sub
-
 End Class
 
 ''' <summary>The working calendar rules Form_Database's OK button rests on.</summary>

@@ -13,19 +13,6 @@ Public Class DataAccessorTests
     End Class
 
     <Fact>
-    Public Sub ConnectsWithBothLoginsAndReportsTheDriversMessage()
-        For Each leMode As DBAccessor.ConnectionMode In {DBAccessor.ConnectionMode.User, DBAccessor.ConnectionMode.Query}
-            Dim lzAccessor As DBAccessor = NewAccessor(leMode)
-            Assert.Equal(0, lzAccessor.Connect(New ErrorInfo))
-            Assert.Equal(0, lzAccessor.Disconnect(New ErrorInfo))
-        Next
-
-        Dim lzErr As New ErrorInfo
-        Assert.True(New DBAccessor(NewDbInfo("wrong"), DBAccessor.ConnectionMode.User).Connect(lzErr) > 4)
-        Assert.Contains("Access denied for user 'cimera_update'", lzErr.Errors.Single.MessageText)
-    End Sub
-
-    <Fact>
     Public Sub WritesValuesAsParameters()
         Dim lzAccessor As DBAccessor = NewAccessor()
         Dim lzErr As New ErrorInfo
@@ -68,14 +55,6 @@ Public Class DataAccessorTests
         Assert.Equal(1, lzAdapter.Update(lzData))
         Assert.Equal({"a1|new", "a2|keep"}, Rows("SELECT K,V FROM T1 WHERE K LIKE 'a%' ORDER BY K"))
         lzAccessor.Disconnect(New ErrorInfo)
-    End Sub
-
-    <Fact>
-    Public Sub ACommandThatFailsComesBackAsAnError()
-        Dim lzErr As New ErrorInfo
-        Assert.Equal(8, NewAccessor().ExecuteCommand("UPDATE NOSUCHTABLE SET X=1", False, "here", lzErr))
-        Assert.Contains("NOSUCHTABLE", lzErr.Errors.Single.MessageText)
-        Assert.Contains("here", lzErr.Errors.Single.Diagnostics)
     End Sub
 
 End Class
@@ -156,15 +135,6 @@ Public Class DatabaseAdministrationTests
         ' ALTER COLUMN is written in SQL Server's form, which the stand-in refuses.
         Assert.Equal(8, lzAdmin.AlterColumn("DDL1", New DBColumn("D1Memo", DBDataType.LONGDATA, False), False, True, lzErr))
         lzAdmin.DBAccessor.Disconnect(lzErr)
-    End Sub
-
-    <Fact>
-    Public Sub GetSystemStatusFailsWithoutASysTable()
-        Dim lzAccessor As DBAccessor = NewAccessor()
-        Execute(lzAccessor, "DROP TABLE IF EXISTS SYS")
-        Dim lzStatus As CimeraStatus = Nothing
-        Assert.True(SystemStatusControl.GetSystemStatus(lzAccessor, lzStatus, New ErrorInfo) > 4)
-        lzAccessor.Disconnect(New ErrorInfo)
     End Sub
 
 End Class

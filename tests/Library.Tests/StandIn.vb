@@ -1,10 +1,10 @@
 ''' <summary>The SQL Server stand-in (MariaDB, database CimeraDbo) as the tests reach it.</summary>
 Friend Module StandIn
 
-    Public Function NewDbInfo(Optional ByVal rstrUpdatePassword As String = "UpdatePass1") As DbInfo
+    Public Function NewDbInfo() As DbInfo
         Return New DbInfo("CimeraDbo", DbInfo.DBSystemType.SQLServer, DbInfo.DBConnectionType.ODBC, False,
                           "Driver={MariaDB Unicode};Server=127.0.0.1;Database=CimeraDbo;", "CimeraDbo",
-                          "cimera_update", rstrUpdatePassword, "", "cimera_query", "QueryPass1", "")
+                          "cimera_update", "UpdatePass1", "", "cimera_query", "QueryPass1", "")
     End Function
 
     Public Function NewAccessor(Optional ByVal reMode As DBAccessor.ConnectionMode = DBAccessor.ConnectionMode.User) As DBAccessor

@@ -76,31 +76,6 @@ Public Class ItemType
         miCacheUpdateLevel = riCacheUpdateLevel
     End Sub
 
-    ''' <summary>
-    ''' Reads a type as XMLSerializeObject writes it; every element must be present.
-    ''' </summary>
-    Public Sub New(ByVal rzXMLSerializedObject As XMLSerializedObject)
-        Me.New(rzXMLSerializedObject.GetValue("ObjID"), rzXMLSerializedObject.GetValue("ContainerObjID"),
-               New KeyList(rzXMLSerializedObject.GetSerializedObject("SupplementalObjIDs")),
-               rzXMLSerializedObject.GetValue("Name"), rzXMLSerializedObject.GetValue("Desc"),
-               rzXMLSerializedObject.GetValue("LifeCycleObjID"), CInt(rzXMLSerializedObject.GetValue("Category")),
-               CBool(rzXMLSerializedObject.GetValue("IsVersionable")), CBool(rzXMLSerializedObject.GetValue("IsFile")),
-               CBool(rzXMLSerializedObject.GetValue("IsChangeAgent")), CBool(rzXMLSerializedObject.GetValue("IsListAllowed")),
-               rzXMLSerializedObject.GetValue("CIObjSpecFormat"), rzXMLSerializedObject.GetValue("CIVObjSpecFormat"),
-               rzXMLSerializedObject.GetValue("AutoGenPrefix"),
-               New ItemThresholds(rzXMLSerializedObject.GetSerializedObject("Thresholds")),
-               rzXMLSerializedObject.GetValue("CISortFields"), rzXMLSerializedObject.GetValue("CIVSortFields"),
-               CInt(rzXMLSerializedObject.GetValue("Uniqueness")), CInt(rzXMLSerializedObject.GetValue("CacheUpdateLevel")))
-        CIFields = New FieldDefCollection(rzXMLSerializedObject.GetSerializedObject("CIFields"))
-        CIFieldRules = New FieldRuleCollection(rzXMLSerializedObject.GetSerializedObject("CIFieldRules"))
-        CIDisplayItems = New FormDisplayItemCollection(rzXMLSerializedObject.GetSerializedObject("CIDisplayItems"))
-        CISections = New FormSectionCollection(rzXMLSerializedObject.GetSerializedObject("CISections"))
-        CIVFields = New FieldDefCollection(rzXMLSerializedObject.GetSerializedObject("CIVFields"))
-        CIVFieldRules = New FieldRuleCollection(rzXMLSerializedObject.GetSerializedObject("CIVFieldRules"))
-        CIVDisplayItems = New FormDisplayItemCollection(rzXMLSerializedObject.GetSerializedObject("CIVDisplayItems"))
-        CIVSections = New FormSectionCollection(rzXMLSerializedObject.GetSerializedObject("CIVSections"))
-    End Sub
-
     Public ReadOnly Property ObjectID As String
         Get
             Return mstrObjID
