@@ -192,6 +192,7 @@ Public Class Form_CreateAccessDB
                 Me.txtFilePath.Enabled = True
                 Me.lblFilePath.Enabled = True
             End If
+            SetOKButton()
 
         Catch ex As Exception
             Form_ErrorDisplay.Display(CimeraUtilError.CSU001(ex))

@@ -163,6 +163,7 @@ Partial Public Class Form_Database
                 txtReportingQueryPassword.Text = ""
             Else
                 txtReportingConnString.Text = mzCimeraDb.ReportingDb.ConnectionString
+                chkReportingUnicode.Checked = mzCimeraDb.ReportingDb.Unicode
                 txtReportingOwner.Text = mzCimeraDb.ReportingDb.Owner
                 txtReportingUpdateUserid.Text = mzCimeraDb.ReportingDb.DBUpdateUserid
                 txtReportingQueryUserid.Text = mzCimeraDb.ReportingDb.DBQueryUserid

@@ -113,11 +113,13 @@ Public Class Form_SelectPackage
             ' Check that the header text is not bigger than the found
             ' column width.  If it is then extend it to fit the header
             ' text
-            If zColumnhdr.Width < CreateGraphics().MeasureString(zColumnhdr.Text, Font).Width + 3 Then
-                ' Width -1 fits the widest item and -2 fits the header text; -2 is used only when
-                ' the items are narrower than the header plus a 3 pixel margin.
-                zColumnhdr.Width = -2
-            End If
+            Using zGraphics As Graphics = CreateGraphics()
+                If zColumnhdr.Width < zGraphics.MeasureString(zColumnhdr.Text, Font).Width + 3 Then
+                    ' Width -1 fits the widest item and -2 fits the header text; -2 is used only when
+                    ' the items are narrower than the header plus a 3 pixel margin.
+                    zColumnhdr.Width = -2
+                End If
+            End Using
 
         Next zColumnhdr
 

@@ -4,8 +4,8 @@ Imports ZalvaRen.Cimera.Server
 Public Class SchemaUpgrader
     ''' <summary>
     ''' Returns 0 on success, or the first code above 4 met. rstrInitialSchemaLevel is the level
-    ''' read at the start. rstrFinalSchemaLevel is set only if the upgrade step returned without
-    ''' error.
+    ''' read at the start. rstrFinalSchemaLevel is set after each upgrade step that returned without
+    ''' error, to the level it reached.
     ''' </summary>
     Public Shared Function UpgradeDB(ByVal rzDBAccessor As Common.DBAccessor, ByRef rstrInitialSchemaLevel As String, ByRef rstrFinalSchemaLevel As String, rzErr As Common.ErrorInfo) As Integer
         Dim lzStatus As Common.CimeraStatus = Nothing
@@ -55,6 +55,7 @@ Public Class SchemaUpgrader
             ' Cases match the level's text exactly and must follow gcstrSchemaList. 9.1.0, the
             ' last level, has no case, so an up-to-date database falls to Case Else and its level
             ' is rewritten unchanged.
+            Dim lstrLevelBefore As String = lzCurrentSchemaLevel.ToString
             Select Case lzCurrentSchemaLevel.ToString
                 Case "4.0.0"
                     lintRetVal = Upgrade4_0_0to5_0_0.Upgrade(lzDBAdmin, lzInitialSchemaLevel, lzFinalSchemaLevel, blnNeedNewIndexes, lzCurrentSchemaLevel, rzErr)
@@ -124,11 +125,9 @@ Public Class SchemaUpgrader
                 Return lintRetVal
             End If
 
-            ' A failure restoring the status returns 4, below the error threshold, after the level
-            ' has already been written.
             lintRetVal = SystemStatusControl.SetSystemStatus(rzDBAccessor, lzStatus2.Status, rzErr)
             If lintRetVal > 4 Then
-                Return 4
+                Return lintRetVal
             End If
             If rzDBAccessor.InTransaction Then
                 lintRetVal = rzDBAccessor.CommitTransaction(rzErr)
@@ -136,8 +135,8 @@ Public Class SchemaUpgrader
                     Return lintRetVal
                 End If
             End If
-            ' The loop always ends after one pass, so one call applies at most one upgrade step.
-            Exit While
+            ' A step that leaves the level where it was (one cancelled at its prompt) ends the loop.
+            If lzCurrentSchemaLevel.ToString = lstrLevelBefore Then blnGoAgain = False
         End While
 
         ' Indexes are rebuilt after the commit, outside any transaction, from the schema file of

@@ -31,7 +31,8 @@ Public Class Upgrade5_0_0to5_1_0
 
             Dim lerInfo As New ErrorInfo
             Dim lda As IDataAdapter = Nothing
-            li_rc = rzDBAdmin.DBAccessor.GetDataAdapter(lda, lstrSelect, lerInfo)
+            li_rc = rzDBAdmin.DBAccessor.GetDataAdapter(lda, lstrSelect, rzErr)
+            If (li_rc > 4) Then Return li_rc
             Dim ds As New DataSet
             lda.Fill(ds)
             lerInfo = New ErrorInfo
@@ -49,7 +50,8 @@ Public Class Upgrade5_0_0to5_1_0
             lstrSelect = "SELECT CIObjID,CIVersionUserData FROM CIV"
 
             lerInfo = New ErrorInfo
-            li_rc = rzDBAdmin.DBAccessor.GetDataAdapter(lda, lstrSelect, lerInfo)
+            li_rc = rzDBAdmin.DBAccessor.GetDataAdapter(lda, lstrSelect, rzErr)
+            If (li_rc > 4) Then Return li_rc
             ds = New DataSet
             lda.Fill(ds)
 

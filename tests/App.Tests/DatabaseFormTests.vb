@@ -106,6 +106,9 @@ Public Class DatabaseFormTests
 
     <Fact>
     Public Sub UpdateSavesTheChange()
+        Dim zDb As CimeraDb = NewCimeraDb("CimeraDbo")
+        zDb.ReportingDb = New DbInfo("CimeraDbo", DbInfo.DBSystemType.SQLServer, DbInfo.DBConnectionType.SQLCONN, True, "Server=127.0.0.1;Database=Rep;",
+                                     "CimeraDbo", "cimera_update", "UpdatePass1", "", "cimera_query", "QueryPass1", "")
         Drive(Sub(zForm, zDriver)
                   zDriver.Answer(Of Form_Database)(Sub(f)
                                                        f.txtDescription.Text = "Changed"
@@ -113,9 +116,10 @@ Public Class DatabaseFormTests
                                                    End Sub)
                   ClickMenu(zForm, "Update", "CimeraDbo")
                   Assert.Contains("CimeraDbo Changed", Listed(zForm))
-              End Sub, NewCimeraDb("CimeraDbo"), NewCimeraDb("Other"))
+              End Sub, zDb, NewCimeraDb("Other"))
 
         Assert.Equal("Changed", Saved.Single(Function(d) d.DBID = "CimeraDbo").Description)
+        Assert.True(Saved.Single(Function(d) d.DBID = "CimeraDbo").ReportingDb.Unicode)
     End Sub
 
     ''' <summary>The definition is one the program wrote itself (its DBName is its DBID), so an untouched form equals it.</summary>

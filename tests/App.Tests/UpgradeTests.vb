@@ -1,5 +1,5 @@
 ''' <summary>
-''' J8, the schema upgrade, one step a call, and the metadata the upgrade steps read and rewrite,
+''' J8, the schema upgrade, step by step to the last level, and the metadata the upgrade steps read and rewrite,
 ''' against the SQL Server stand-in.
 ''' </summary>
 Public Class UpgradeTests
@@ -57,29 +57,31 @@ Public Class UpgradeTests
     Private Const StatusXml As String = "<Status><ObjID>STA:DONE</ObjID><Name>Done</Name><Desc>Finished</Desc><Static>False</Static>" _
         & "<Workflow>True</Workflow><Change>False</Change><Final>True</Final><CacheUpdateLevel>2</CacheUpdateLevel></Status>"
 
+    ''' <summary>The steps run on until the stand-in refuses the ALTER COLUMN of the step from 7.0.0.</summary>
     <Fact>
-    Public Sub UpgradeDBTakesOneStepAndRestoresTheStatus()
+    Public Sub UpgradeDBStepsOnAndKeepsEachLevelReached()
         Dim lzAccessor As DBAccessor = InitAt("5.1.0")
         Execute(lzAccessor, "INSERT INTO FLR (FLRObjID,FLRField,FLRSeqNo) VALUES ('CI:1','fld:tname',1)")
 
-        Assert.True(Upgrade(lzAccessor) = 0, Messages(mzErr))
+        Assert.True(Upgrade(lzAccessor) > 4)
 
-        Assert.Equal({"5.1.0", "5.1.1"}, {mstrInitial, mstrFinal})
-        Assert.Equal({"5.1.1|0"}, Rows("SELECT SYSDBSchema,SYSStatus FROM SYS"))
+        Assert.Equal({"5.1.0", "7.0.0"}, {mstrInitial, mstrFinal})
+        Assert.Equal("DBA006E", mzErr.Errors.Single.MessageID)
+        Assert.Equal({"7.0.0"}, Rows("SELECT SYSDBSchema FROM SYS"))
         Assert.Equal({"FLD:TNAME"}, Rows("SELECT FLRField FROM FLR"))
     End Sub
 
     <Fact>
     Public Sub UpgradeFromTheMainWindowShowsBothLevels()
-        InitAt("5.1.0").Disconnect(New ErrorInfo)
+        InitAt("9.0.0").Disconnect(New ErrorInfo)
         Using lzForm As New Form_Databases, lzDriver As New UiDriver
             lzForm.Show()
             lzDriver.Answer(Of Form_GetAdminUserPass)(Sub(f) f.cmdOK.PerformClick()).AcceptErrorDisplay()
             ClickMenu(lzForm, "Upgrade", "UPG")
 
             lzDriver.Verify()
-            Assert.StartsWith("CSU017I Database upgrade of 'UPG' from Schema Level 5.1.0 to 5.1.1 completed successfully.", lzDriver.Shown(0))
-            Assert.Equal("Stopped 5.1.1", Row(lzForm, "UPG"))
+            Assert.StartsWith("CSU017I Database upgrade of 'UPG' from Schema Level 9.0.0 to 9.1.0 completed successfully.", lzDriver.Shown(0))
+            Assert.Equal("Stopped 9.1.0", Row(lzForm, "UPG"))
 
             ' A 4.0.0 upgrade cancelled at its prompt shows the cancellation before CSU017.
             InitAt("4.0.0").Disconnect(New ErrorInfo)
@@ -138,23 +140,28 @@ Public Class UpgradeTests
         Assert.Equal({"4.0.0|0"}, Rows("SELECT SYSDBSchema,SYSStatus FROM SYS"))
     End Sub
 
+    Private Delegate Function UpgradeStep(ByVal rzDBAdmin As DBAdministrator, ByVal rzInitialSchemaLevel As SchemaLevel, ByVal rzTargetSchemaLevel As SchemaLevel,
+                                          ByRef rblnIndexesDeleted As Boolean, ByRef rzSchemaLevel As SchemaLevel, ByVal rzErr As ErrorInfo) As Integer
+
     ''' <summary>
-    ''' Each step whose DDL the stand-in takes (4.0.0 asks first; 7.0.0 and 8.0.1 alter columns)
-    ''' leaves the columns and indexes of a database initialised at the next level.
+    ''' Each step whose DDL the stand-in takes (4.0.0 asks first; 7.0.0 and 8.0.1 alter columns),
+    ''' run alone, leaves the columns and indexes of a database initialised at the level it reached.
     ''' </summary>
     <Fact>
     Public Sub EachStepLeavesTheTablesOfTheNextLevel()
-        Dim lstrLevels() As String = gcstrSchemaList.Split(","c)
-        For lintIndex As Integer = 1 To lstrLevels.Length - 2
-            If {"7.0.0", "8.0.1"}.Contains(lstrLevels(lintIndex)) Then Continue For
-            InitAt(lstrLevels(lintIndex + 1)).Disconnect(New ErrorInfo)
-            Dim lzExpected As List(Of String) = Shape()
+        Dim lzSteps As New Dictionary(Of String, UpgradeStep) From {
+            {"5.0.0", AddressOf Upgrade5_0_0to5_1_0.Upgrade}, {"5.1.0", AddressOf Upgrade5_1_0to5_1_1.Upgrade}, {"5.1.1", AddressOf Upgrade5_1_1to5_2_0.Upgrade},
+            {"5.2.0", AddressOf Upgrade5_2_0to6_0_0.Upgrade}, {"6.0.0", AddressOf upgrade6_0_0to7_0_0.Upgrade}, {"8.0.0", AddressOf upgrade8_0_0to8_0_1.Upgrade},
+            {"9.0.0", AddressOf upgrade9_0_0to9_1_0.Upgrade}}
+        For Each lzStep As KeyValuePair(Of String, UpgradeStep) In lzSteps
+            Dim lzAccessor As DBAccessor = InitAt(lzStep.Key)
+            Dim lzLevel As New SchemaLevel(lzStep.Key), lblnIndexesDeleted As Boolean
+            Assert.True(lzStep.Value(New DBAdministrator(lzAccessor), lzLevel, lzLevel, lblnIndexesDeleted, lzLevel, mzErr) = 0, lzStep.Key & ": " & Messages(mzErr))
+            lzAccessor.Disconnect(New ErrorInfo)
+            Dim lzReached As List(Of String) = Shape()
 
-            Dim lzAccessor As DBAccessor = InitAt(lstrLevels(lintIndex))
-            Assert.True(Upgrade(lzAccessor) = 0, lstrLevels(lintIndex) & ": " & Messages(mzErr))
-
-            Assert.Equal(lstrLevels(lintIndex + 1), mstrFinal)
-            Assert.Equal(lzExpected, Shape())
+            InitAt(lzLevel.ToString).Disconnect(New ErrorInfo)
+            Assert.Equal(Shape(), lzReached)
         Next
     End Sub
 
@@ -218,9 +225,9 @@ Public Class UpgradeTests
         Insert(lzAccessor, "CI", "CIID", "CI:2", "CIName", "B", "CIOwner", "U", "CIType", "TYP:A")
         Insert(lzAccessor, "CIV", "CIObjID", "CIV:1", "CIVCIID", "CI:1", "CIVersionName", "1", "CIStatus", "STA:DONE", "CIVersionUserData", UserData("FIL:5678", "", "notes.txt"))
 
-        Assert.True(Upgrade(lzAccessor) = 0, Messages(mzErr))
+        Upgrade(lzAccessor)
 
-        Assert.Equal("5.1.0", mstrFinal)
+        Assert.True(mstrFinal = "7.0.0", Messages(mzErr))
         Assert.Equal({"1234 plan.doc"}, Directory.GetFiles(mzCimeraDb.ItemLibrary, "1234*").Select(Function(f) Path.GetFileName(f)))
         ' The key is rewritten though 5678.ilm is missing; an item without user data is left alone.
         Assert.Equal({"CI:1|" & UserData("FIL:1234 plan.doc", "/docs/plan.doc", "plan"), "CI:2|"}, Rows("SELECT CIID,CIUserData FROM CI ORDER BY CIID"))
