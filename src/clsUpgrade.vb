@@ -29,13 +29,11 @@ Public Class Upgrade5_0_0to5_1_0
             ' first and the user data column second.
             Dim lstrSelect As String = "SELECT CIID,CIUserData FROM CI"
 
-            Dim lerInfo As New ErrorInfo
             Dim lda As IDataAdapter = Nothing
             li_rc = rzDBAdmin.DBAccessor.GetDataAdapter(lda, lstrSelect, rzErr)
             If (li_rc > 4) Then Return li_rc
             Dim ds As New DataSet
             lda.Fill(ds)
-            lerInfo = New ErrorInfo
 
             ' When processing fails, the return comes before Update, so no CI row is written back.
             li_rc = ProcessUserData(lstrItemLibrary, ds, rzErr)
@@ -49,13 +47,11 @@ Public Class Upgrade5_0_0to5_1_0
 
             lstrSelect = "SELECT CIObjID,CIVersionUserData FROM CIV"
 
-            lerInfo = New ErrorInfo
             li_rc = rzDBAdmin.DBAccessor.GetDataAdapter(lda, lstrSelect, rzErr)
             If (li_rc > 4) Then Return li_rc
             ds = New DataSet
             lda.Fill(ds)
 
-            lerInfo = New ErrorInfo
             li_rc = ProcessUserData(lstrItemLibrary, ds, rzErr)
 
             If li_rc > 4 Then
