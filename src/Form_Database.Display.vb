@@ -313,7 +313,7 @@ Partial Public Class Form_Database
 
     End Sub
 
-    Private Sub cboDataSrcType_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboConnType.ValueChanged
+    Private Sub cboConnType_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboConnType.ValueChanged
 
         Try
             SetTestConnectionButton()

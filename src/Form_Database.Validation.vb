@@ -22,7 +22,7 @@ Partial Public Class Form_Database
         Dim sWebUrl As String
         Dim tzCimeraTimeStart As CimeraTime
         Dim tzCimeraTimeEnd As CimeraTime
-        Dim rzDb As CimeraDb
+        Dim zCimeraDb As CimeraDb
 
         Try
 
@@ -169,16 +169,16 @@ Partial Public Class Form_Database
             End If
 
 
-            rzDb = BuildCimeraDbFromForm()
+            zCimeraDb = BuildCimeraDbFromForm()
 
             ' In Update mode an unchanged record leaves DialogResult unset, so the dialog stays
             ' open. The result depends on CimeraDb.Equals.
-            If meMode = DisplayMode.Update AndAlso rzDb.Equals(mzCimeraDb) Then
+            If meMode = DisplayMode.Update AndAlso zCimeraDb.Equals(mzCimeraDb) Then
                 MsgBox("No Changes Made!")
             Else
                 ' mzCimeraDb is replaced only after every check has passed; setting DialogResult
                 ' closes the modal dialog.
-                mzCimeraDb = rzDb
+                mzCimeraDb = zCimeraDb
                 Me.DialogResult = DialogResult.OK
             End If
 

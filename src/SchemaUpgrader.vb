@@ -41,8 +41,8 @@ Public Class SchemaUpgrader
 
             ' The status before the step is kept so it can be restored once the new level is
             ' recorded.
-            Dim lzStatus2 As Common.CimeraStatus = Nothing
-            lintRetVal = SystemStatusControl.GetSystemStatus(rzDBAccessor, lzStatus2, rzErr)
+            Dim lzStatusBefore As Common.CimeraStatus = Nothing
+            lintRetVal = SystemStatusControl.GetSystemStatus(rzDBAccessor, lzStatusBefore, rzErr)
             If lintRetVal > 4 Then
                 Return lintRetVal
             End If
@@ -125,7 +125,7 @@ Public Class SchemaUpgrader
                 Return lintRetVal
             End If
 
-            lintRetVal = SystemStatusControl.SetSystemStatus(rzDBAccessor, lzStatus2.Status, rzErr)
+            lintRetVal = SystemStatusControl.SetSystemStatus(rzDBAccessor, lzStatusBefore.Status, rzErr)
             If lintRetVal > 4 Then
                 Return lintRetVal
             End If

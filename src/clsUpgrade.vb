@@ -306,12 +306,12 @@ Public Class upgrade6_0_0to7_0_0
             If liRC > 4 Then Return liRC
 
 
-            Dim lzPubTarer As New DBTable("PUG")
-            lzPubTarer.Columns.Add(New DBColumn("PUGPUBID", DBDataType.ID, False, 50))
-            lzPubTarer.Columns.Add(New DBColumn("PUGGroupId", DBDataType.ID, False, 50))
+            Dim lzPugTable As New DBTable("PUG")
+            lzPugTable.Columns.Add(New DBColumn("PUGPUBID", DBDataType.ID, False, 50))
+            lzPugTable.Columns.Add(New DBColumn("PUGGroupId", DBDataType.ID, False, 50))
             ' One index spans both PUG columns and uses the same flags as the PUBID index.
-            lzPubTarer.AddIndexForColumns("PUGIDGroup", New ZalvaRen.Cimera.Common.Strings("PUGPUBID,PUGGroupId"), True, True, True)
-            liRC = rzDBAdmin.CreateTable(lzPubTarer, rzErr)
+            lzPugTable.AddIndexForColumns("PUGIDGroup", New ZalvaRen.Cimera.Common.Strings("PUGPUBID,PUGGroupId"), True, True, True)
+            liRC = rzDBAdmin.CreateTable(lzPugTable, rzErr)
             If liRC > 4 Then Return liRC
 
             rzSchemaLevel = New SchemaLevel("7.0.0")

@@ -53,14 +53,14 @@ Public Class upgrade9_0_0to9_1_0
                 Else
                     Dim lstrContainer As String = ""
                     Dim lSupplemental As New KeyList
-                    For Each itt As String In lExistingType.ParentTypeObjectIDs
-                        If IsRootBased(itt, lOldTypes) Then
+                    For Each lstrParentTypeID As String In lExistingType.ParentTypeObjectIDs
+                        If IsRootBased(lstrParentTypeID, lOldTypes) Then
                             ' When several parents lead back to a root, the last one becomes the
                             ' container. The earlier ones are kept neither as container nor as
                             ' supplemental.
-                            lstrContainer = itt
+                            lstrContainer = lstrParentTypeID
                         Else
-                            lSupplemental.Add(itt)
+                            lSupplemental.Add(lstrParentTypeID)
                         End If
                     Next
 
