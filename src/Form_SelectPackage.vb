@@ -56,7 +56,7 @@ Public Class Form_SelectPackage
                 ' The file name is the text after the last backslash, e.g. "C:\Meta\a.xml" gives
                 ' "a.xml".
                 Dim zSplit() As String = zXMLFilePath.Split("\"c)
-                Dim zXMLFileName As String = CStr(zSplit(zSplit.Length - 1))
+                Dim zXMLFileName As String = zSplit(zSplit.Length - 1)
 
                 ' Only XmlException is caught here, so a malformed file is reported and skipped;
                 ' any other exception ends the whole load.

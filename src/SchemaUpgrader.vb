@@ -11,7 +11,7 @@ Public Class SchemaUpgrader
         Dim lzStatus As Common.CimeraStatus = Nothing
         Dim lintRetVal As Integer
 
-        Dim lstrSQL = "SELECT * FROM " & rzDBAccessor.GetTableRef("SYS")
+        Dim lstrSQL As String
 
         ' Errors from this first read go to a separate ErrorInfo, not to rzErr.
         lintRetVal = SystemStatusControl.GetSystemStatus(rzDBAccessor, lzStatus, New Common.ErrorInfo)
@@ -46,8 +46,7 @@ Public Class SchemaUpgrader
             If lintRetVal > 4 Then
                 Return lintRetVal
             End If
-            Dim lenumNewStatus As Common.CimeraStatus.DBStatus = Common.CimeraStatus.DBStatus.kDBStatusSchemaUpgradeInProgress
-            lintRetVal = SystemStatusControl.SetSystemStatus(rzDBAccessor, lenumNewStatus, rzErr)
+            lintRetVal = SystemStatusControl.SetSystemStatus(rzDBAccessor, Common.CimeraStatus.DBStatus.kDBStatusSchemaUpgradeInProgress, rzErr)
             If lintRetVal > 4 Then
                 Return lintRetVal
             End If
