@@ -1,6 +1,6 @@
 ''' <summary>
-''' Creating, updating, displaying and testing a database definition (J2 to J5) from the main
-''' window, with Form_Database answered as a user answers it.
+''' Creating, updating, displaying and testing a database definition from the main window,
+''' with Form_Database answered as a user answers it.
 ''' </summary>
 Public Class DatabaseFormTests
 

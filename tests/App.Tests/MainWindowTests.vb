@@ -1,4 +1,7 @@
-''' <summary>The start (J1, J10) and the main window's own jobs: J6, J7 and J9.</summary>
+''' <summary>
+''' The start, an unhandled exception, and the main window's own jobs: a new JET database,
+''' initialising a database and importing a metadata package.
+''' </summary>
 Public Class MainWindowTests
 
     ''' <summary>Runs the program's start; each run registers its exception handler once more.</summary>

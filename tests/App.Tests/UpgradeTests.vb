@@ -1,5 +1,5 @@
 ''' <summary>
-''' J8, the schema upgrade, step by step to the last level, and the metadata the upgrade steps read and rewrite,
+''' The schema upgrade, step by step to the last level, and the metadata the upgrade steps read and rewrite,
 ''' against the SQL Server stand-in.
 ''' </summary>
 Public Class UpgradeTests
