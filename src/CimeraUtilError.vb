@@ -86,12 +86,10 @@ Public Class CimeraUtilError
         , ByVal rstrMessage As String, ByVal rstrDiagnostics As String) As CimeraError
 
         ' A blank or whitespace-only message is replaced with a default, so the header is
-        ' never empty. rstrMessage is ByVal, so the caller's string is left unchanged.
+        ' never empty.
         If rstrMessage.Trim = "" Then
             rstrMessage = "Non-zero return code returned by Schema Upgrader"
         End If
-        ' The letter is appended to "CSU020" at run time. For example, the letter "E" gives
-        ' the id "CSU020E".
         Return New CimeraError("CSU020" & CimeraError.GetErrorLetterCode(rintRC), _
              rstrMessage _
             , "From Schema Upgrader: " & rstrUpgrader & vbNewLine _

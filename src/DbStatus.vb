@@ -1,5 +1,5 @@
 ''' <summary>
-''' Database states; members take implicit values 0 through 7 in order.
+''' Database states.
 ''' </summary>
 Public Enum DbStatus
 	Empty

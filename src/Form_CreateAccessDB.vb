@@ -121,7 +121,6 @@ Public Class Form_CreateAccessDB
 
             ' Check / Create the directory
             Try
-                ' CreateDirectory also creates any missing parent folders.
                 If Not Directory.Exists(lstrDBDir) Then
                     Directory.CreateDirectory(lstrDBDir)
                 End If

@@ -67,8 +67,6 @@ Partial Public Class Form_Database
         ' Db types
         Dim ztype As DbInfo.DBSystemType
         cboDBType.Items.Clear()
-        ' GetValues returns the values in ascending order. Each item stores the numeric value as
-        ' its DataValue and the enum name as its text.
         For Each zValue As Integer In System.Enum.GetValues(GetType(DbInfo.DBSystemType))
             ztype = zValue
             cboDBType.Items.Add(zValue, ztype.ToString)

@@ -75,15 +75,12 @@ Public Class ItemType_9_0_0
     ''' stored data.
     ''' </summary>
     Public Sub New(ByVal rzSO As SerializedObject)
-        ' Index 0 is the object ID and index 1 the cache update level. Convert.ToInt32 returns
-        ' 0 for Nothing and throws FormatException for non-numeric text.
+        ' Index 0 is the object ID and index 1 the cache update level.
         MyBase.New(rzSO.GetString(0), Convert.ToInt32(rzSO.GetString(1)))
         ParentTypeObjectIDs = New KeyList(rzSO.GetSO(2))
         Name = rzSO.GetString(3)
         Description = rzSO.GetString(4)
         LifeCycleObjectId = rzSO.GetString(5)
-        ' The stored text is converted to Boolean implicitly. "True" or "False" in any case,
-        ' or a number, converts; any other text throws InvalidCastException.
         mblnIsCreatable = rzSO.GetString(6)
         mblnIsVersionable = rzSO.GetString(7)
         IsFile = rzSO.GetString(8)
