@@ -3,14 +3,6 @@ Imports ZalvaRen.Cimera.Common
 Partial Public Class Form_Database
     Inherits System.Windows.Forms.Form
 
-#Region "Controls"
-
-#End Region
-
-#Region "Member variables"
-
-#End Region
-
 #Region "Interface"
 
     ''' <summary>
